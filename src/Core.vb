@@ -276,22 +276,22 @@ Public Module Core
             If Encryption Then
                 RaiseEvent CheckPoint("Beginning encryption ...", False)
                 Dim File As String
-                For Each File In System.IO.Directory.GetFileSystemEntries("reports\")
+                For Each File In System.IO.Directory.GetFileSystemEntries("reports/")
                     If Not System.IO.Directory.Exists(File) Then
                         If System.IO.File.Exists(File) Then
                             RaiseEvent CheckPoint("Encrypting " & File.ToString & " ...", True)
-                            Result = Encrypt(File, "reports\" & System.IO.Path.GetFileNameWithoutExtension(File) & ".enc")
+                            Result = Encrypt(File, "reports/" & System.IO.Path.GetFileNameWithoutExtension(File) & ".enc")
                             If Not Result Then
                                 Exit For
                             End If
                         End If
                     End If
                 Next
-                For Each File In System.IO.Directory.GetFileSystemEntries("groups\")
+                For Each File In System.IO.Directory.GetFileSystemEntries("groups/")
                     If Not System.IO.Directory.Exists(File) Then
                         If System.IO.File.Exists(File) Then
                             RaiseEvent CheckPoint("Encrypting " & File.ToString & " ...", True)
-                            Result = Encrypt(File, "groups\" & System.IO.Path.GetFileNameWithoutExtension(File) & ".enc")
+                            Result = Encrypt(File, "groups/" & System.IO.Path.GetFileNameWithoutExtension(File) & ".enc")
                             If Not Result Then
                                 Exit For
                             End If
@@ -300,7 +300,7 @@ Public Module Core
                 Next
                 If Result Then
                     RaiseEvent CheckPoint("Removing unencrypted files ...", False)
-                    For Each File In System.IO.Directory.GetFileSystemEntries("reports\")
+                    For Each File In System.IO.Directory.GetFileSystemEntries("reports/")
                         If Not System.IO.Directory.Exists(File) Then
                             If System.IO.File.Exists(File) Then
                                 If System.IO.Path.GetExtension(File) = ".htm" Then
@@ -310,7 +310,7 @@ Public Module Core
                             End If
                         End If
                     Next
-                    For Each File In System.IO.Directory.GetFileSystemEntries("groups\")
+                    For Each File In System.IO.Directory.GetFileSystemEntries("groups/")
                         If Not System.IO.Directory.Exists(File) Then
                             If System.IO.File.Exists(File) Then
                                 If System.IO.Path.GetExtension(File) = ".soap" Then
@@ -333,7 +333,7 @@ Public Module Core
                     OleDBConn.Close()
                 Else
                     RaiseEvent CheckPoint("Failure occured, performing undo ...", False)
-                    For Each File In System.IO.Directory.GetFileSystemEntries("reports\")
+                    For Each File In System.IO.Directory.GetFileSystemEntries("reports/")
                         If Not System.IO.Directory.Exists(File) Then
                             If System.IO.File.Exists(File) Then
                                 If System.IO.Path.GetExtension(File) = ".enc" Then
@@ -360,22 +360,22 @@ Public Module Core
             If Encryption Then
                 RaiseEvent CheckPoint("Beginning decryption ...", False)
                 Dim File As String
-                For Each File In System.IO.Directory.GetFileSystemEntries("reports\")
+                For Each File In System.IO.Directory.GetFileSystemEntries("reports/")
                     If Not System.IO.Directory.Exists(File) Then
                         If System.IO.File.Exists(File) Then
                             RaiseEvent CheckPoint("Decrypting " & File.ToString & " ...", True)
-                            Result = Decrypt(File, "reports\" & System.IO.Path.GetFileNameWithoutExtension(File) & ".htm")
+                            Result = Decrypt(File, "reports/" & System.IO.Path.GetFileNameWithoutExtension(File) & ".htm")
                             If Not Result Then
                                 Exit For
                             End If
                         End If
                     End If
                 Next
-                For Each File In System.IO.Directory.GetFileSystemEntries("groups\")
+                For Each File In System.IO.Directory.GetFileSystemEntries("groups/")
                     If Not System.IO.Directory.Exists(File) Then
                         If System.IO.File.Exists(File) Then
                             RaiseEvent CheckPoint("Decrypting " & File.ToString & " ...", True)
-                            Result = Decrypt(File, "groups\" & System.IO.Path.GetFileNameWithoutExtension(File) & ".soap")
+                            Result = Decrypt(File, "groups/" & System.IO.Path.GetFileNameWithoutExtension(File) & ".soap")
                             If Not Result Then
                                 Exit For
                             End If
@@ -384,7 +384,7 @@ Public Module Core
                 Next
                 If Result Then
                     RaiseEvent CheckPoint("Removing encrypted files ...", False)
-                    For Each File In System.IO.Directory.GetFileSystemEntries("reports\")
+                    For Each File In System.IO.Directory.GetFileSystemEntries("reports/")
                         If Not System.IO.Directory.Exists(File) Then
                             If System.IO.File.Exists(File) Then
                                 If System.IO.Path.GetExtension(File) = ".enc" Then
@@ -394,7 +394,7 @@ Public Module Core
                             End If
                         End If
                     Next
-                    For Each File In System.IO.Directory.GetFileSystemEntries("groups\")
+                    For Each File In System.IO.Directory.GetFileSystemEntries("groups/")
                         If Not System.IO.Directory.Exists(File) Then
                             If System.IO.File.Exists(File) Then
                                 If System.IO.Path.GetExtension(File) = ".enc" Then
@@ -415,7 +415,7 @@ Public Module Core
                     OleDBConn.Close()
                 Else
                     RaiseEvent CheckPoint("Failure occured, performing undo ...", False)
-                    For Each File In System.IO.Directory.GetFileSystemEntries("reports\")
+                    For Each File In System.IO.Directory.GetFileSystemEntries("reports/")
                         If Not System.IO.Directory.Exists(File) Then
                             If System.IO.File.Exists(File) Then
                                 If System.IO.Path.GetExtension(File) = ".htm" Then

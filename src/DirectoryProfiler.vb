@@ -126,12 +126,12 @@ Partial Module ReportGroups
 
 
                         'Call image shrinker to create thumbnail
-                        ShrinkCopyImage(s, ImageDir & "\" & Cnt.ToString & Extension)
-                        If System.IO.File.GetAttributes(ImageDir & "\" & Cnt.ToString & Extension) = FileAttributes.ReadOnly Then
-                            System.IO.File.SetAttributes(ImageDir & "\" & Cnt.ToString & Extension, FileAttributes.Normal)
+                        ShrinkCopyImage(s, ImageDir & "/" & Cnt.ToString & Extension)
+                        If System.IO.File.GetAttributes(ImageDir & "/" & Cnt.ToString & Extension) = FileAttributes.ReadOnly Then
+                            System.IO.File.SetAttributes(ImageDir & "/" & Cnt.ToString & Extension, FileAttributes.Normal)
                         End If
 
-                        strWholeLine = strWholeLine & "<td><img src=" & ImageDir.Replace("reports\", "") & "\" & Cnt.ToString & Extension & "></img></td>"
+                        strWholeLine = strWholeLine & "<td><img src=" & ImageDir.Replace("reports/", "") & "/" & Cnt.ToString & Extension & "></img></td>"
                         Cnt = Cnt + 1
 
 
@@ -263,8 +263,8 @@ Partial Module ReportGroups
 
                                 RaiseEvent CheckPoint("Imaging file " & Path.GetFileName(strFilePath) & " ...", False)
                                 'Call image shrinker to create thumbnail
-                                ShrinkCopyImage(strFilePath, fileDir & "\" & tempFile.ToString & Extension)
-                                strWholeLineTwo = strWholeLineTwo & "<td><img src=" & fileDir.Replace("reports\", "") & "\" & tempFile.ToString & Extension & "></img></td>"
+                                ShrinkCopyImage(strFilePath, fileDir & "/" & tempFile.ToString & Extension)
+                                strWholeLineTwo = strWholeLineTwo & "<td><img src=" & fileDir.Replace("reports/", "") & "/" & tempFile.ToString & Extension & "></img></td>"
                                 tempFile = tempFile + 1
 
                             Else

@@ -261,6 +261,7 @@ Partial Public Class FileData
             ContextMenu2.MenuItems(7).Enabled = Not (val)
 
             ContextMenu2.MenuItems(8).Enabled = val
+            ContextMenu2.MenuItems(9).Enabled = True
         End If
     End Sub
 
@@ -371,7 +372,7 @@ Partial Public Class FileData
         UpdateSecurityInfo()
     End Sub
 
-    Private Sub TabControl1_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub TabControl1_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles TabControl1.DrawItem
         Dim tabCtl As TabControl = DirectCast(sender, TabControl)
         ' The header strip is 2 pixels taller than the first tab, so it covers the extra height
         ' given to the selected tab below.
@@ -418,7 +419,7 @@ Partial Public Class FileData
 
     End Sub
 
-    Private Sub DateTimePicker1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DateTimePicker1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePicker1.ValueChanged
         'descr: prevent time shifts, error.
         DateTimePicker2.MinDate = DateTimePicker1.Value
     End Sub
@@ -517,6 +518,17 @@ Partial Public Class FileData
     ''' against it with " [ACTIVE]" appended.
     ''' </summary>
     Public Shared ActiveReportGroup As String
+    Public Shared ConnStr As String
+    Public Shared sInfo As SecurityInfo
+    ' the last report ID, or the text of the link that closed the status window
+    Public Shared Param As Object
+    Public t1 As System.Threading.Thread
+    Private ActiveStatus As Status
+    Private aE As Core.AssemblyExposer
+    Private Registered As Boolean
+    Private ReportDir As String = "reports/"
+    Private ReportGroupDir As String = "groups/"
+    Private SessionTime As Date = Date.Now
 
 #Region "windows form designer controls"
 

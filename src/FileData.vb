@@ -20,7 +20,7 @@ Partial Public Class FileData
         End If
     End Sub
 
-    Private Sub FileData_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FileData_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The database file is resolved against the current working directory when the form loads,
         ' not against the executable's folder.
         ConnStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & System.Environment.CurrentDirectory.ToString & "\_00db;"
@@ -74,6 +74,7 @@ Partial Public Class FileData
         Try
             ' UpdateSecurityInfo fills sInfo, which the password check below reads. An exception
             ' in an earlier call skips the calls after it.
+            RadioButton1.Checked = True
             UpdateReportGroupMenu()
             UpdateListView()
             UpdateSecurityInfo()
@@ -147,7 +148,7 @@ Partial Public Class FileData
         End If
     End Sub
 
-    Private Sub FileData_Activated(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub FileData_Activated(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Activated
         UpdateListView()
     End Sub
 
@@ -229,7 +230,7 @@ Partial Public Class FileData
     End Sub
 
     ' handles selecting the target directory for a case file
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim dr As DialogResult
         dr = FolderBrowserDialog1.ShowDialog
         If dr = Windows.Forms.DialogResult.OK Then
@@ -238,11 +239,11 @@ Partial Public Class FileData
     End Sub
 
     ' handles opening the directory where reports are stored 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' open the reports folder
         Dim proc As New System.Diagnostics.Process
         proc.StartInfo.UseShellExecute = True
-        System.Diagnostics.Process.Start(System.Environment.CurrentDirectory.ToString & "\reports")
+        System.Diagnostics.Process.Start(System.Environment.CurrentDirectory.ToString & "/reports")
     End Sub
 
     ' restores content of a panel
@@ -287,6 +288,65 @@ Partial Public Class FileData
                 TextBox4.Text = OpenFileDialog1.FileName.ToString
             End If
         End If
+    End Sub
+
+    ' handles creating a directory profile of the target directory
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        If Not Directory.Exists(TextBox2.Text) Then
+            MsgBox("Please select an existing target directory.")
+            Exit Sub
+        End If
+        Dim dp As New ReportGroups.DirectoryProfiler
+        dp.ReportDirectory = ReportDir
+        dp.TargetDirectory = TextBox2.Text
+        dp.IncludeSubDir = CheckBox1.Checked
+        dp.LinkImages = CheckBox2.Checked
+        dp.IsDated = CheckBox9.Checked
+        dp.StartDate = DateTimePicker1.Value
+        dp.EndDate = DateTimePicker2.Value
+        dp.IsTagged = CheckBox10.Checked
+        dp.Keywords = TextBox3.Text
+        dp.OnlyShowRelevant = CheckBox5.Checked
+        dp.Description = TextBox1.Text
+        AddHandler dp.CheckPoint, AddressOf CheckPoint_Called
+        RunReport(Sub()
+                      dp.GetInfo()
+                      CheckPoint_Called("DONE", False)
+                  End Sub, TabPage1)
+    End Sub
+
+    ' handles extracting links and cookies from index.dat files
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
+        If CheckBox3.Checked = False And Not (File.Exists(TextBox4.Text) Or Directory.Exists(TextBox4.Text)) Then
+            MsgBox("Please select an existing index.dat file or directory.")
+            Exit Sub
+        End If
+        Dim we As New ReportGroups.WindexExtractor
+        If CheckBox3.Checked Then
+            we.SearchMode = ReportGroups.WindexExtractor.Mode.Intelligent
+        Else
+            we.SearchMode = ReportGroups.WindexExtractor.Mode.Dumb
+            we.TargetDirectory = TextBox4.Text
+        End If
+        we.ReportDirectory = ReportDir
+        we.IsDated = CheckBox7.Checked
+        we.StartDate = DateTimePicker3.Value
+        we.EndDate = DateTimePicker4.Value
+        we.IsTagged = CheckBox8.Checked
+        we.Keywords = TextBox5.Text
+        we.OnlyShowRelevant = CheckBox11.Checked
+        we.Description = TextBox6.Text
+        AddHandler we.CheckPoint, AddressOf CheckPoint_Called
+        RunReport(AddressOf we.StartScan, TabPage2)
+    End Sub
+
+    ' runs a report on thread t1 behind the status window, then shows the reports
+    Private Sub RunReport(ByVal Job As System.Threading.ThreadStart, ByVal Page As TabPage)
+        t1 = New System.Threading.Thread(Job)
+        FireStatus()
+        UpdateListView()
+        RestorePanel(Page)
+        TabControl1.SelectedTab = TabPage3
     End Sub
 
     ' refreshes the report list
@@ -342,8 +402,9 @@ Partial Public Class FileData
     ' fires a status screen and updates it
     Private Sub FireStatus()
         ' ActiveStatus is assigned before ShowDialog, which blocks until the window closes, so
-        ' CheckPoint_Called can reach it in the meantime.
+        ' CheckPoint_Called can reach it in the meantime; t1 starts once the window is shown.
         ActiveStatus = New Status
+        AddHandler ActiveStatus.Shown, Sub() t1.Start()
         ActiveStatus.ShowDialog(Me)
     End Sub
 
@@ -631,5 +692,68 @@ Partial Public Class FileData
             UpdateListView()
         End If
     End Sub
+
+    Private Sub MenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem1.Click
+        'desc: open report, decrypted first when encryption is on
+        Dim FileName As String = ReportDir & ListView1.SelectedItems(0).SubItems(2).Text
+        If sInfo.Encrypt = True Then
+            Dim Decrypter As New Core.Evvetia(sInfo.Password)
+            Decrypter.Decrypt(FileName & ".enc", FileName & ".htm")
+        End If
+        System.Diagnostics.Process.Start(Path.GetFullPath(FileName & ".htm"))
+    End Sub
+
+    Private Sub MenuItem22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem22.Click
+        'desc: edit case file
+        Dim GroupName As String = ListBox1.SelectedItem
+        If GroupName = ActiveReportGroup & " [ACTIVE]" Then GroupName = ActiveReportGroup
+        Dim Row As Object() = GroupRow(GroupName)
+        Dim ce As New CaseEdit
+        ce.MyID = Row(0)
+        ce.TextBox7.Text = Row(1)
+        ce.TextBox8.Text = Row(3)
+        ce.ShowDialog(Me)
+        UpdateReportGroupMenu()
+    End Sub
+
+    ' opens the summary sheet of the active case, from its detail file or new from its row
+    Public Sub OpenCaseSummarySheet()
+        Dim Row As Object() = GroupRow(ActiveReportGroup)
+        Dim FileName As String = ReportGroupDir & Row(0)
+        Dim Sheet As ReportGroups.CoverSheet
+        If sInfo.Encrypt And File.Exists(FileName & ".enc") Then
+            Dim Decrypter As New Core.Evvetia(sInfo.Password)
+            Decrypter.Decrypt(FileName & ".enc", FileName & ".soap")
+        End If
+        If File.Exists(FileName & ".soap") Then
+            Sheet = Core.Communicate.GetSOAP(FileName & ".soap")
+        Else
+            Sheet = New ReportGroups.CoverSheet
+            Sheet.ReportGroupID = Row(0)
+            Sheet.ReportGroup = Row(1)
+            Sheet.CreationDate = Row(2)
+            Sheet.ReportGroupNotes = Row(3)
+        End If
+        If sInfo.Encrypt Then File.Delete(FileName & ".soap")
+
+        Dim cs As New CaseSheet
+        cs.Sheet = Sheet
+        cs.FileName = FileName
+        cs.ShowDialog(Me)
+    End Sub
+
+    ' reads the Groups row of a case: ID, Group Name, Created, Notes
+    Private Function GroupRow(ByVal GroupName As String) As Object()
+        Dim DB As New OleDbConnection(ConnStr)
+        Dim SQL As New OleDbCommand("SELECT [ID], [Group Name], [Created], [Notes] FROM Groups WHERE [Group Name] = ?", DB)
+        SQL.Parameters.AddWithValue("@GroupName", GroupName)
+        DB.Open()
+        Dim dr As OleDbDataReader = SQL.ExecuteReader
+        dr.Read()
+        Dim Row As Object() = {dr("ID"), dr("Group Name"), dr("Created"), dr("Notes")}
+        dr.Close()
+        DB.Close()
+        Return Row
+    End Function
 
 End Class

@@ -297,15 +297,15 @@ Partial Module ReportGroups
 
             strFile = CType(cmd.ExecuteScalar, String)
 
-            If System.IO.Directory.Exists("reports\") Then
-                If System.IO.File.Exists("reports\" & strFile & ".htm") Then
-                    System.IO.File.Delete("reports\" & strFile & ".htm")
+            If System.IO.Directory.Exists("reports/") Then
+                If System.IO.File.Exists("reports/" & strFile & ".htm") Then
+                    System.IO.File.Delete("reports/" & strFile & ".htm")
                 End If
-                If System.IO.File.Exists("reports\" & strFile & ".enc") Then
-                    System.IO.File.Delete("reports\" & strFile & ".enc")
+                If System.IO.File.Exists("reports/" & strFile & ".enc") Then
+                    System.IO.File.Delete("reports/" & strFile & ".enc")
                 End If
-                If System.IO.Directory.Exists("reports\" & strFile & "_FILES") Then
-                    For Each s As String In System.IO.Directory.GetFiles("reports\" & strFile & "_FILES")
+                If System.IO.Directory.Exists("reports/" & strFile & "_FILES") Then
+                    For Each s As String In System.IO.Directory.GetFiles("reports/" & strFile & "_FILES")
                         Try
                             System.IO.File.SetAttributes(s, IO.FileAttributes.Normal)
                             System.IO.File.Delete(s)
@@ -315,7 +315,7 @@ Partial Module ReportGroups
                         End Try
                     Next
                     Try
-                        System.IO.Directory.Delete("reports\" & strFile & "_FILES")
+                        System.IO.Directory.Delete("reports/" & strFile & "_FILES")
                     Catch ex As Exception
                         Retval = False
                         MsgBox("Coud not delete directory reports\" & strFile & "_FILES")

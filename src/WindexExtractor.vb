@@ -203,8 +203,8 @@ Partial Module ReportGroups
 
         Public Sub CreateHtmFile()
 
-            If Not System.IO.Directory.Exists("reports\") Then
-                System.IO.Directory.CreateDirectory("reports\")
+            If Not System.IO.Directory.Exists("reports/") Then
+                System.IO.Directory.CreateDirectory("reports/")
             End If
 
             Dim sOldFile As String
