@@ -308,10 +308,10 @@ Partial Public Class FileData
         dp.Keywords = TextBox3.Text
         dp.OnlyShowRelevant = CheckBox5.Checked
         dp.Description = TextBox1.Text
-        AddHandler dp.CheckPoint, AddressOf CheckPoint_Called
+        AddHandler dp.CheckPoint, AddressOf RunCheckPoint
         RunReport(Sub()
                       dp.GetInfo()
-                      CheckPoint_Called("DONE", False)
+                      RunCheckPoint("DONE", False)
                   End Sub, TabPage1)
     End Sub
 
@@ -336,17 +336,23 @@ Partial Public Class FileData
         we.Keywords = TextBox5.Text
         we.OnlyShowRelevant = CheckBox11.Checked
         we.Description = TextBox6.Text
-        AddHandler we.CheckPoint, AddressOf CheckPoint_Called
+        AddHandler we.CheckPoint, AddressOf RunCheckPoint
         RunReport(AddressOf we.StartScan, TabPage2)
     End Sub
 
     ' runs a report on thread t1 behind the status window, then shows the reports
     Private Sub RunReport(ByVal Job As System.Threading.ThreadStart, ByVal Page As TabPage)
         t1 = New System.Threading.Thread(Job)
+        t1.Start()
         FireStatus()
         UpdateListView()
         RestorePanel(Page)
         TabControl1.SelectedTab = TabPage3
+    End Sub
+
+    ' hands a run's progress from thread t1 to the window's own thread
+    Private Sub RunCheckPoint(ByVal Message As String, ByVal Append As Boolean)
+        Invoke(New Action(Of String, Boolean)(AddressOf CheckPoint_Called), Message, Append)
     End Sub
 
     ' refreshes the report list
@@ -402,9 +408,8 @@ Partial Public Class FileData
     ' fires a status screen and updates it
     Private Sub FireStatus()
         ' ActiveStatus is assigned before ShowDialog, which blocks until the window closes, so
-        ' CheckPoint_Called can reach it in the meantime; t1 starts once the window is shown.
+        ' CheckPoint_Called can reach it in the meantime.
         ActiveStatus = New Status
-        AddHandler ActiveStatus.Shown, Sub() t1.Start()
         ActiveStatus.ShowDialog(Me)
     End Sub
 

@@ -26,7 +26,8 @@ Namespace Global.System.Data.OleDb
 
         Public Sub Open()
             Dim IsNew As Boolean = Not File.Exists(FileName)
-            Sqlite = New SqliteConnection("Data Source=" & FileName & ";Version=3")
+            ' write-ahead logging lets one connection write while another reads, as Jet does
+            Sqlite = New SqliteConnection("Data Source=" & FileName & ";Version=3;Journal Mode=WAL")
             Sqlite.Open()
             If IsNew Then
                 Dim Schema As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "_00db.sql")

@@ -11,7 +11,7 @@ Public MustInherit Class Workspace
     Implements IDisposable
 
     Protected ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "forensicscan-" & Guid.NewGuid.ToString("N"))
-    Protected ReadOnly Opened As String = Path.Combine(Folder, "opened")
+    Private ReadOnly Opened As String = Path.Combine(Folder, "opened")
     Private ReadOnly Previous As String = Environment.CurrentDirectory
     Private ReadOnly PreviousPath As String = Environment.GetEnvironmentVariable("PATH")
     Private ReadOnly Timers As New List(Of Timer)
@@ -54,6 +54,15 @@ Public MustInherit Class Workspace
         Answer(Function(f) f.GetType.Name = "MessageBoxForm", Sub(f) f.DialogResult = Result)
     End Sub
 
+    ' the name the program last handed to xdg-open, which runs on its own
+    Protected Function OpenedName() As String
+        For Wait As Integer = 1 To 100
+            If File.Exists(Opened) AndAlso File.ReadAllText(Opened).EndsWith(vbLf) Then Exit For
+            Threading.Thread.Sleep(50)
+        Next
+        Return File.ReadAllLines(Opened).Last()
+    End Function
+
     ' starts the program as its Main does; the Register window that comes first is closed
     Protected Function StartProgram() As FileData
         Answer(Of Register)(Sub(r) r.Close())
@@ -80,7 +89,7 @@ Public MustInherit Class Workspace
         Dim Database As String = Path.Combine(Folder, "_00db")
         Dim IsNew As Boolean = Not File.Exists(Database)
         Dim Rows As New List(Of Object())
-        Using Connection As New SqliteConnection("Data Source=" & Database & ";Version=3")
+        Using Connection As New SqliteConnection("Data Source=" & Database & ";Version=3;Journal Mode=WAL")
             Connection.Open()
             If IsNew Then
                 Call New SqliteCommand(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "_00db.sql")), Connection).ExecuteNonQuery()

@@ -1,0 +1,100 @@
+Public Class SecurityTests
+    Inherits Workspace
+
+    Private Function SecurityRow() As Object()
+        Return Query("SELECT HASH, Encrypt FROM Security WHERE ID = 1001001").Single()
+    End Function
+
+    <Fact>
+    Public Sub ApplyingAndRemovingSecurityEncryptsAndDecryptsReportsAndSheets()
+        SecurityRow()
+        Directory.CreateDirectory("reports")
+        Directory.CreateDirectory("groups")
+        File.WriteAllText("reports/a.htm", "<html>report a</html>")
+        Directory.CreateDirectory("reports/a_FILES")
+        Core.Communicate.PutSOAP(New ReportGroups.CoverSheet With {.ReportGroup = "Case A", .Conclusions = "None."}, "groups/1.soap")
+        Dim Security As New Core.Evvetia("pw") With {.Password = "pw", .Encryption = True}
+
+        Security.ApplySecurity()
+        Assert.Equal({"reports/a.enc", "reports/a_FILES"}, Directory.GetFileSystemEntries("reports").OrderBy(Function(f) f))
+        Assert.Equal({"groups/1.enc"}, Directory.GetFiles("groups"))
+        Assert.NotEqual("<html>report a</html>", File.ReadAllText("reports/a.enc"))
+        Assert.Equal({Core.Evvetia.EncryptPassword("pw"), True}, SecurityRow())
+
+        Security.RemoveSecurity()
+        Assert.Equal("<html>report a</html>", File.ReadAllText("reports/a.htm"))
+        Assert.Equal({"reports/a.htm", "reports/a_FILES"}, Directory.GetFileSystemEntries("reports").OrderBy(Function(f) f))
+        Assert.Equal("None.", CType(Core.Communicate.GetSOAP("groups/1.soap"), ReportGroups.CoverSheet).Conclusions)
+        Assert.Equal({"groups/1.soap"}, Directory.GetFiles("groups"))
+        Assert.Equal({"", False}, SecurityRow())
+    End Sub
+
+    <Fact>
+    Public Sub GateKeeperRefusesAWrongPasswordAndAdmitsTheRightOne()
+        Query("UPDATE Security SET HASH = ?", Core.Evvetia.EncryptPassword("pw"))
+        Dim Refused As Boolean
+        Answer(Of GateKeeper)(Sub(g)
+                                  g.TextBox1.Text = "wrong"
+                                  g.Button1.PerformClick()
+                                  Refused = g.Visible AndAlso g.Label2.Text = "Wrong password."
+                                  g.TextBox1.Text = "pw"
+                                  g.Button1.PerformClick()
+                              End Sub)
+        Dim Main As FileData = StartProgram()
+
+        Assert.True(Refused)
+        Assert.True(Main.Visible)
+        Assert.Equal("Password Enforced", Main.Label17.Text)
+        Assert.Equal("Encryption Disabled", Main.Label8.Text)
+    End Sub
+
+    <Fact>
+    Public Sub SecurityPanelChangesNothingWhileUnregistered()
+        Dim Main As FileData = StartProgram()
+        Dim Asked As Boolean
+        Answer(Of SecurityPanel)(Sub(p)
+                                     p.TextBox1.Text = "pw"
+                                     p.TextBox2.Text = "pw"
+                                     p.CheckBox1.Checked = True
+                                     Answer(Of Register)(Sub(r)
+                                                             Asked = True
+                                                             r.Close()
+                                                         End Sub)
+                                     p.Button1.PerformClick()
+                                     p.Close()
+                                 End Sub)
+        Main.MenuItem10.PerformClick()
+
+        Assert.True(Asked)
+        Assert.Equal({"", False}, SecurityRow())
+        Assert.Equal("Password Disabled", Main.Label17.Text)
+    End Sub
+
+    <Fact>
+    Public Sub CaseSheetIsKeptEncryptedWhileEncryptionIsOn()
+        Dim ID As Long = AddCase("Case A")
+        Query("UPDATE Security SET HASH = ?, Encrypt = 1", Core.Evvetia.EncryptPassword("pw"))
+        Answer(Of GateKeeper)(Sub(g)
+                                  g.TextBox1.Text = "pw"
+                                  g.Button1.PerformClick()
+                              End Sub)
+        Dim Main As FileData = StartProgram()
+        OpenCase(Main, "Case A")
+        Answer(Of CaseSheet)(Sub(s)
+                                 s.TextBox8.Text = "Encrypted conclusions."
+                                 s.Button1.PerformClick()
+                                 s.Close()
+                             End Sub)
+        Main.MenuItem23.PerformClick()
+        Assert.Equal({"groups/" & ID & ".enc"}, Directory.GetFiles("groups"))
+
+        Dim ReadBack As String = Nothing
+        Answer(Of CaseSheet)(Sub(s)
+                                 ReadBack = s.TextBox8.Text
+                                 s.Close()
+                             End Sub)
+        Main.MenuItem23.PerformClick()
+        Assert.Equal("Encrypted conclusions.", ReadBack)
+        Assert.Equal({"groups/" & ID & ".enc"}, Directory.GetFiles("groups"))
+    End Sub
+End Class
