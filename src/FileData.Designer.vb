@@ -300,6 +300,7 @@ Partial Class FileData
         Me.TabControl1.SelectedIndex = 0
         Me.TabControl1.Size = New System.Drawing.Size(752, 470)
         Me.TabControl1.TabIndex = 2
+        Me.TabControl1.TabStop = False
         '
         'TabPage6
         '
