@@ -52,9 +52,8 @@ Public Class SecurityPanel
     ' writes the password hash alone, without encryption
     Private Sub WriteHash(ByVal Hash As String)
         Dim DB As New OleDbConnection(FileData.ConnStr)
-        Dim SQL As New OleDbCommand("UPDATE Security SET [HASH] = ?, [Encrypt] = ? WHERE [ID] = 1001001", DB)
+        Dim SQL As New OleDbCommand("UPDATE Security SET [HASH] = ? WHERE [ID] = 1001001", DB)
         SQL.Parameters.AddWithValue("@HASH", Hash)
-        SQL.Parameters.AddWithValue("@Encrypt", False)
         DB.Open()
         SQL.ExecuteNonQuery()
         DB.Close()

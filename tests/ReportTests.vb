@@ -73,13 +73,7 @@ Public Class ReportTests
     <Fact>
     Public Sub EncryptedReportIsOpenedBackToItsHtml()
         AddCase("Case A")
-        Query("UPDATE Security SET HASH = ?, Encrypt = 1", Core.Evvetia.EncryptPassword("pw"))
-        Answer(Of GateKeeper)(Sub(g)
-                                  g.TextBox1.Text = "pw"
-                                  g.Button1.PerformClick()
-                              End Sub)
-        Dim Main As FileData = StartProgram()
-        OpenCase(Main, "Case A")
+        Dim Main As FileData = StartEncrypted("Case A")
         Dim Name As String = MakeReport(New ReportGroups.DirectoryProfiler, FileData.sInfo.Encrypt)
         Assert.Equal({"reports/" & Name & ".enc"}, Directory.GetFiles("reports"))
 

@@ -73,13 +73,7 @@ Public Class SecurityTests
     <Fact>
     Public Sub CaseSheetIsKeptEncryptedWhileEncryptionIsOn()
         Dim ID As Long = AddCase("Case A")
-        Query("UPDATE Security SET HASH = ?, Encrypt = 1", Core.Evvetia.EncryptPassword("pw"))
-        Answer(Of GateKeeper)(Sub(g)
-                                  g.TextBox1.Text = "pw"
-                                  g.Button1.PerformClick()
-                              End Sub)
-        Dim Main As FileData = StartProgram()
-        OpenCase(Main, "Case A")
+        Dim Main As FileData = StartEncrypted("Case A")
         Answer(Of CaseSheet)(Sub(s)
                                  s.TextBox8.Text = "Encrypted conclusions."
                                  s.Button1.PerformClick()

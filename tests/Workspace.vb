@@ -84,6 +84,18 @@ Public MustInherit Class Workspace
         Main.Button8.PerformClick()
     End Sub
 
+    ' starts the program with password "pw" and encryption on, and opens a listed case
+    Protected Function StartEncrypted(ByVal Name As String) As FileData
+        Query("UPDATE Security SET HASH = ?, Encrypt = 1", Core.Evvetia.EncryptPassword("pw"))
+        Answer(Of GateKeeper)(Sub(g)
+                                  g.TextBox1.Text = "pw"
+                                  g.Button1.PerformClick()
+                              End Sub)
+        Dim Main As FileData = StartProgram()
+        OpenCase(Main, Name)
+        Return Main
+    End Function
+
     ' runs SQL on the working folder's database, which is made from _00db.sql when missing
     Protected Function Query(ByVal Sql As String, ByVal ParamArray Values() As Object) As List(Of Object())
         Dim Database As String = Path.Combine(Folder, "_00db")
