@@ -371,17 +371,19 @@ Public Module Core
                         End If
                     End If
                 Next
-                For Each File In System.IO.Directory.GetFileSystemEntries("groups/")
-                    If Not System.IO.Directory.Exists(File) Then
-                        If System.IO.File.Exists(File) Then
-                            RaiseEvent CheckPoint("Decrypting " & File.ToString & " ...", True)
-                            Result = Decrypt(File, "groups/" & System.IO.Path.GetFileNameWithoutExtension(File) & ".soap")
-                            If Not Result Then
-                                Exit For
+                If Result Then
+                    For Each File In System.IO.Directory.GetFileSystemEntries("groups/")
+                        If Not System.IO.Directory.Exists(File) Then
+                            If System.IO.File.Exists(File) Then
+                                RaiseEvent CheckPoint("Decrypting " & File.ToString & " ...", True)
+                                Result = Decrypt(File, "groups/" & System.IO.Path.GetFileNameWithoutExtension(File) & ".soap")
+                                If Not Result Then
+                                    Exit For
+                                End If
                             End If
                         End If
-                    End If
-                Next
+                    Next
+                End If
                 If Result Then
                     RaiseEvent CheckPoint("Removing encrypted files ...", False)
                     For Each File In System.IO.Directory.GetFileSystemEntries("reports/")

@@ -198,6 +198,7 @@ Partial Public Class FileData
 
     Private Sub ListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
         'desc: select one of many report goups.
+        If IsNothing(ListBox1.SelectedItem) Then Exit Sub
         Label19.Text = ReportGroupDates(ListBox1.SelectedItem)
         Label11.Text = ReportGroupNotes(ListBox1.SelectedItem)
     End Sub

@@ -93,6 +93,21 @@ Public Class CaseTests
     End Sub
 
     <Fact>
+    Public Sub ClearingTheCaseSelectionKeepsTheCaseLabels()
+        AddCase("Case A")
+        Dim Main As FileData = StartProgram()
+        Main.TabControl1.SelectedTab = Main.TabPage6
+        Main.ListBox1.SelectedItem = "Case A"
+        Assert.Equal("Notes of Case A", Main.Label11.Text)
+        Dim Created As String = Main.Label19.Text
+
+        ' as the list rebuilt by a double-click does
+        Main.ListBox1.SelectedIndex = -1
+        Assert.Equal("Notes of Case A", Main.Label11.Text)
+        Assert.Equal(Created, Main.Label19.Text)
+    End Sub
+
+    <Fact>
     Public Sub CaseSheetIsSavedReadBackAndTurnedIntoTheCoverPage()
         Dim ID As Long = AddCase("Case A")
         Dim Main As FileData = StartProgram()

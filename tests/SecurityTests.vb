@@ -30,6 +30,34 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
+    Public Sub RemovingSecurityUndoesAndKeepsTheEncryptedFilesWhenAReportCannotBeDecrypted()
+        Directory.CreateDirectory("reports")
+        Directory.CreateDirectory("groups")
+        For Each Name As String In {"a", "b", "c", "d"}
+            File.WriteAllText("reports/" & Name & ".htm", "<html>report " & Name & "</html>")
+        Next
+        Core.Communicate.PutSOAP(New ReportGroups.CoverSheet With {.Conclusions = "None."}, "groups/1.soap")
+        Dim Security As New Core.Evvetia("pw") With {.Password = "pw", .Encryption = True}
+        Security.ApplySecurity()
+        ' as Open Report leaves it
+        File.WriteAllText("reports/b.htm", "<html>report b</html>")
+        Dim Encrypted As String() = {"reports/a.enc", "reports/b.enc", "reports/c.enc", "reports/d.enc"}
+
+        AnswerMessage(DialogResult.OK)
+        Answer(Function(f) f.GetType.Name = "MessageBoxForm" AndAlso f.Text = "Error Applying Security", Sub(f) f.DialogResult = DialogResult.OK)
+        Security.RemoveSecurity()
+        Assert.Equal(Encrypted, Directory.GetFiles("reports").OrderBy(Function(f) f))
+        Assert.Equal({"groups/1.enc"}, Directory.GetFiles("groups"))
+        Assert.Equal({Core.Evvetia.EncryptPassword("pw"), True}, SecurityRow())
+
+        Security.RemoveSecurity()
+        Assert.Equal("<html>report c</html>", File.ReadAllText("reports/c.htm"))
+        Assert.Equal(Encrypted.Select(Function(f) f.Replace(".enc", ".htm")), Directory.GetFiles("reports").OrderBy(Function(f) f))
+        Assert.Equal({"groups/1.soap"}, Directory.GetFiles("groups"))
+        Assert.Equal({"", False}, SecurityRow())
+    End Sub
+
+    <Fact>
     Public Sub GateKeeperRefusesAWrongPasswordAndAdmitsTheRightOne()
         Query("UPDATE Security SET HASH = ?", Core.Evvetia.EncryptPassword("pw"))
         Dim Refused As Boolean
