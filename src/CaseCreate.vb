@@ -17,8 +17,11 @@ Public Class CaseCreate
             command.Parameters.Add("?", System.Data.OleDb.OleDbType.Date).Value = Date.Now()
             command.Parameters.Add("?", System.Data.OleDb.OleDbType.LongVarWChar).Value = TextBox8.Text
             conn.Open()
-            command.ExecuteNonQuery()
-            conn.Close()
+            Try
+                command.ExecuteNonQuery()
+            Finally
+                conn.Close()
+            End Try
             ' The active case is set by name, and only after the insert returns, so a failed
             ' insert leaves it unchanged.
             If CheckBox12.Checked = True Then FileData.ActiveReportGroup = TextBox7.Text

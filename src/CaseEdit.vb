@@ -18,8 +18,11 @@ Public Class CaseEdit
             command.Parameters.Add("?", System.Data.OleDb.OleDbType.VarWChar).Value = TextBox7.Text
             command.Parameters.Add("?", System.Data.OleDb.OleDbType.LongVarWChar).Value = TextBox8.Text
             conn.Open()
-            command.ExecuteNonQuery()
-            conn.Close()
+            Try
+                command.ExecuteNonQuery()
+            Finally
+                conn.Close()
+            End Try
             Me.Close()
         Else
             ' An empty name writes nothing and keeps the dialog open.

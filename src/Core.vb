@@ -49,8 +49,11 @@ Public Module Core
             Dim X As New System.Xml.Serialization.XmlSerializer(_Object.GetType)
             Dim FS As New FileStream(FileName, FileMode.Open)
             Dim o As Object
-            o = X.Deserialize(FS)
-            FS.Close()
+            Try
+                o = X.Deserialize(FS)
+            Finally
+                FS.Close()
+            End Try
             Return o
         End Function
     End Class
@@ -179,7 +182,7 @@ Public Module Core
                 strArray = Encrypted.Split(New [Char]() {"."c})
 
                 For Each strNumber In strArray
-                    DecryptPassword &= Chr(Integer.Parse(strNumber) - HashValue).ToString
+                    DecryptPassword &= ChrW(Integer.Parse(strNumber) - HashValue).ToString
                 Next
             Catch e As Exception
             End Try
@@ -202,11 +205,12 @@ Public Module Core
 
         ' Encrypt a file - requires a source and dest file name
         Public Function Encrypt(ByVal inName As String, ByVal outName As String) As Boolean
+            Dim fsInput, fsOutput As System.IO.FileStream
             Try
                 Dim bOut() As Byte = New [Byte](4096) {}
                 Dim lngFleLgth As Long
-                Dim fsInput As New System.IO.FileStream(inName, FileMode.Open, FileAccess.Read)
-                Dim fsOutput As New System.IO.FileStream(outName, FileMode.OpenOrCreate, FileAccess.Write)
+                fsInput = New System.IO.FileStream(inName, FileMode.Open, FileAccess.Read)
+                fsOutput = New System.IO.FileStream(outName, FileMode.OpenOrCreate, FileAccess.Write)
                 fsOutput.SetLength(0)
                 Dim intBytesRead, intPosition As Integer
                 intPosition = 0
@@ -229,6 +233,9 @@ Public Module Core
             Catch e As Exception
                 MsgBox(e.Message)
                 Return False
+            Finally
+                If Not fsOutput Is Nothing Then fsOutput.Close()
+                If Not fsInput Is Nothing Then fsInput.Close()
             End Try
 
             Return True
@@ -236,10 +243,11 @@ Public Module Core
 
         ' Decrypt a file - requires a source and dest file name
         Public Function Decrypt(ByVal inName As String, ByVal outName As String) As Boolean
+            Dim fsInput, fsOutput As System.IO.FileStream
             Try
                 Dim bOut() As Byte = New [Byte](4096) {}
-                Dim fsInput As New System.IO.FileStream(inName, FileMode.Open, FileAccess.Read)
-                Dim fsOutput As New System.IO.FileStream(outName, FileMode.OpenOrCreate, FileAccess.Write)
+                fsInput = New System.IO.FileStream(inName, FileMode.Open, FileAccess.Read)
+                fsOutput = New System.IO.FileStream(outName, FileMode.OpenOrCreate, FileAccess.Write)
                 Dim intBytesRead As Integer
                 Dim intPosition As Integer
                 intPosition = 0
@@ -264,6 +272,9 @@ Public Module Core
             Catch e As Exception
                 MsgBox(e.Message & "Please ensure that you are using the correct password.", 0)
                 Return False
+            Finally
+                If Not fsOutput Is Nothing Then fsOutput.Close()
+                If Not fsInput Is Nothing Then fsInput.Close()
             End Try
             Return True
         End Function
@@ -287,17 +298,19 @@ Public Module Core
                         End If
                     End If
                 Next
-                For Each File In System.IO.Directory.GetFileSystemEntries("groups/")
-                    If Not System.IO.Directory.Exists(File) Then
-                        If System.IO.File.Exists(File) Then
-                            RaiseEvent CheckPoint("Encrypting " & File.ToString & " ...", True)
-                            Result = Encrypt(File, "groups/" & System.IO.Path.GetFileNameWithoutExtension(File) & ".enc")
-                            If Not Result Then
-                                Exit For
+                If Result Then
+                    For Each File In System.IO.Directory.GetFileSystemEntries("groups/")
+                        If Not System.IO.Directory.Exists(File) Then
+                            If System.IO.File.Exists(File) Then
+                                RaiseEvent CheckPoint("Encrypting " & File.ToString & " ...", True)
+                                Result = Encrypt(File, "groups/" & System.IO.Path.GetFileNameWithoutExtension(File) & ".enc")
+                                If Not Result Then
+                                    Exit For
+                                End If
                             End If
                         End If
-                    End If
-                Next
+                    Next
+                End If
                 If Result Then
                     RaiseEvent CheckPoint("Removing unencrypted files ...", False)
                     For Each File In System.IO.Directory.GetFileSystemEntries("reports/")
@@ -329,8 +342,11 @@ Public Module Core
                     OleDbCmd.CommandText = "UPDATE Security SET [HASH] = ?,[Encrypt] = " & Encryption & " WHERE [ID] = 1001001"
                     OleDbCmd.Parameters.AddWithValue("@HASH", StrHash)
                     OleDBConn.Open()
-                    OleDbCmd.ExecuteNonQuery()
-                    OleDBConn.Close()
+                    Try
+                        OleDbCmd.ExecuteNonQuery()
+                    Finally
+                        OleDBConn.Close()
+                    End Try
                 Else
                     RaiseEvent CheckPoint("Failure occured, performing undo ...", False)
                     For Each File In System.IO.Directory.GetFileSystemEntries("reports/")
@@ -413,8 +429,11 @@ Public Module Core
                     OleDbCmd.Connection = OleDBConn
                     OleDbCmd.CommandText = "UPDATE Security SET [HASH] = '',[Encrypt] = 0 WHERE [ID] = 1001001"
                     OleDBConn.Open()
-                    OleDbCmd.ExecuteNonQuery()
-                    OleDBConn.Close()
+                    Try
+                        OleDbCmd.ExecuteNonQuery()
+                    Finally
+                        OleDBConn.Close()
+                    End Try
                 Else
                     RaiseEvent CheckPoint("Failure occured, performing undo ...", False)
                     For Each File In System.IO.Directory.GetFileSystemEntries("reports/")
@@ -574,6 +593,7 @@ Public Module Core
                         End Select
                 End Select
             End With
+            Return TypeOS.Unknown
         End Function
 
         Public Shared Function OpSysVersionAsString() As [String]

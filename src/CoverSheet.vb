@@ -66,6 +66,7 @@ Partial Module ReportGroups
 
             Dim TemplateStream As New StreamReader(Core.Util.GetResourceContentAsStream("Cvr_Template"))
             FullHTML = TemplateStream.ReadToEnd()
+            TemplateStream.Close()
 
             Fill(TitleTag, Title)
             Fill(CreationDateTag, CreationDate)

@@ -76,9 +76,9 @@ Partial Module ReportGroups
                 Dim strWholeLine As String = ""
                 Dim AddToReport As Boolean = False
                 RaiseEvent CheckPoint("Processing " & s & " ...", False)
-                dteCreated = File.GetCreationTimeUtc(s)
-                dteLastAccessed = File.GetLastAccessTimeUtc(s)
-                dteLastWritten = File.GetLastWriteTimeUtc(s)
+                dteCreated = File.GetCreationTime(s)
+                dteLastAccessed = File.GetLastAccessTime(s)
+                dteLastWritten = File.GetLastWriteTime(s)
                 If Directory.Exists(s) Then
                     If IncludeSubDir Then
                         WriteSubTable(s, ImageDir, Cnt)
@@ -126,13 +126,18 @@ Partial Module ReportGroups
 
 
                         'Call image shrinker to create thumbnail
-                        ShrinkCopyImage(s, ImageDir & "/" & Cnt.ToString & Extension)
-                        If System.IO.File.GetAttributes(ImageDir & "/" & Cnt.ToString & Extension) = FileAttributes.ReadOnly Then
-                            System.IO.File.SetAttributes(ImageDir & "/" & Cnt.ToString & Extension, FileAttributes.Normal)
-                        End If
+                        Try
+                            ShrinkCopyImage(s, ImageDir & "/" & Cnt.ToString & "." & Extension)
+                            If System.IO.File.GetAttributes(ImageDir & "/" & Cnt.ToString & "." & Extension) = FileAttributes.ReadOnly Then
+                                System.IO.File.SetAttributes(ImageDir & "/" & Cnt.ToString & "." & Extension, FileAttributes.Normal)
+                            End If
 
-                        strWholeLine = strWholeLine & "<td><img src=" & ImageDir.Replace("reports/", "") & "/" & Cnt.ToString & Extension & "></img></td>"
-                        Cnt = Cnt + 1
+                            strWholeLine = strWholeLine & "<td><img src=" & ImageDir.Replace("reports/", "") & "/" & Cnt.ToString & "." & Extension & "></img></td>"
+                            Cnt = Cnt + 1
+                        Catch ex As Exception
+                            ' a picture that cannot be read is reported as in the subfolder tables
+                            strWholeLine = strWholeLine & "<td><font color=red>Access Denied. [" & ex.Message.ToString & "]</font></td>"
+                        End Try
 
 
                     Else
@@ -166,11 +171,10 @@ Partial Module ReportGroups
                         strWholeLine = strWholeLine & "<td>" & dteLastWritten & "</td>"
                     End If
 
+                    strWholeLine = strWholeLine & "</tr>"
                 End If
 
                 'END REGULAR FILE PORTION ++++++++++++++++++++++++++++
-
-                strWholeLine = strWholeLine & "</tr>"
 
                 If Me.OnlyShowRelevant Then
                     If AddToReport Then
@@ -194,6 +198,8 @@ Partial Module ReportGroups
             img = New Bitmap(Source)
             Dim pic As Image = img.GetThumbnailImage(100, 100, myCallback, IntPtr.Zero)
             pic.Save(Destination)
+            pic.Dispose()
+            img.Dispose()
         End Sub
 
         Private Function ThumbnailCallback() As Boolean
@@ -207,6 +213,7 @@ Partial Module ReportGroups
             Dim strWholeLineTwo As String
             Dim nameLen As Integer
             Dim strSubUseColor As String
+            Dim TableStart As Integer = ReportBody.Length
 
             If Me.IsTagged And CheckforKeywords(s) Then
                 AddToReport = True
@@ -263,8 +270,8 @@ Partial Module ReportGroups
 
                                 RaiseEvent CheckPoint("Imaging file " & Path.GetFileName(strFilePath) & " ...", False)
                                 'Call image shrinker to create thumbnail
-                                ShrinkCopyImage(strFilePath, fileDir & "/" & tempFile.ToString & Extension)
-                                strWholeLineTwo = strWholeLineTwo & "<td><img src=" & fileDir.Replace("reports/", "") & "/" & tempFile.ToString & Extension & "></img></td>"
+                                ShrinkCopyImage(strFilePath, fileDir & "/" & tempFile.ToString & "." & Extension)
+                                strWholeLineTwo = strWholeLineTwo & "<td><img src=" & fileDir.Replace("reports/", "") & "/" & tempFile.ToString & "." & Extension & "></img></td>"
                                 tempFile = tempFile + 1
 
                             Else
@@ -298,12 +305,10 @@ Partial Module ReportGroups
                                 strWholeLineTwo = strWholeLineTwo + "<td>" & dteLastWrite & "</td>"
                             End If
 
-
+                            strWholeLineTwo = strWholeLineTwo & "</tr>"
                         End If
 
                         'END REGULAR FILE PORTION ++++++++++++++++++++++++++++
-
-                        strWholeLineTwo = strWholeLineTwo & "</tr>"
 
                     Catch ex As Exception
                         strWholeLineTwo = strWholeLineTwo & "<tr><td colspan=5><font color=red>Access Denied. [" & ex.Message.ToString & "]</font></td></tr>"
@@ -315,16 +320,17 @@ Partial Module ReportGroups
                 Return
 
             Catch ex As Exception
-                ReportBody.Append("<tr><td colspan=5><font color=red>Access Denied. [" & ex.Message.ToString & "]</font></td></tr>")
+                strWholeLineTwo = strWholeLineTwo & "<tr><td colspan=5><font color=red>Access Denied. [" & ex.Message.ToString & "]</font></td></tr>"
+                AddToReport = True
                 Return
             Finally
                 strWholeLineTwo = strWholeLineTwo & "<tr bgcolor=" & Me.HeaderColor & "><td colspan=5><b>END DIRECTORY:</b> <i>" & s.ToString & "</i></td></tr>"
                 If Me.OnlyShowRelevant Then
                     If AddToReport Then
-                        ReportBody.Append(strWholeLineTwo)
+                        ReportBody.Insert(TableStart, strWholeLineTwo)
                     End If
                 Else
-                    ReportBody.Append(strWholeLineTwo)
+                    ReportBody.Insert(TableStart, strWholeLineTwo)
                 End If
             End Try
         End Sub

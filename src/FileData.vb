@@ -72,12 +72,12 @@ Partial Public Class FileData
 
         ' allocate information from reportgroups to components
         Try
-            ' UpdateSecurityInfo fills sInfo, which the password check below reads. An exception
-            ' in an earlier call skips the calls after it.
+            ' UpdateSecurityInfo fills sInfo, which the password check below reads. It comes first,
+            ' as an exception in one call skips the calls after it.
+            UpdateSecurityInfo()
             RadioButton1.Checked = True
             UpdateReportGroupMenu()
             UpdateListView()
-            UpdateSecurityInfo()
         Catch ed As Exception
             MsgBox(ed.Message)
         End Try
@@ -611,7 +611,7 @@ Partial Public Class FileData
         If ActiveReportGroup <> "" Then
             ff = " - " & ActiveReportGroup
         End If
-        TabPage3.Text = "Reports"
+        TabPage3.Text = "Reports" & ff
     End Sub
 
     Private Sub ProcessReportGroupChange(ByVal Sender As Object, ByVal e As System.EventArgs)

@@ -116,6 +116,7 @@ Partial Module ReportGroups
                     Catch ex As Exception
                         MsgBox("Could not create report directory.")
                         ReportDir = ""
+                        Exit Property
                     End Try
                 End If
                 ReportDir = Name
@@ -206,7 +207,7 @@ Partial Module ReportGroups
 
             arrKeywords = Me.Keywords.Split(",")
             For Each output In arrKeywords
-                If s.ToLower.IndexOf(output.Trim.ToLower) >= 0 Then
+                If output.Trim <> "" And s.ToLower.IndexOf(output.Trim.ToLower) >= 0 Then
                     Return True
                 End If
             Next
@@ -229,15 +230,15 @@ Partial Module ReportGroups
             Body = CleanString(Body)
 
             RaiseEvent Checkpoint("Writing report to file ...", False)
-            Dim FileWriter As New StreamWriter(File.Create(Me.ReportDirectory & Me.ReportName & ".htm"))
+            Using FileWriter As New StreamWriter(File.Create(Me.ReportDirectory & Me.ReportName & ".htm"))
 
-            FileWriter.Write("<html><head>")
-            FileWriter.Write("<title>Fenredex Forensic Suite Report</title>")
-            FileWriter.Write(Style)
-            FileWriter.Write("</head><body>")
-            FileWriter.Write(Body)
-            FileWriter.Write("</body></html>")
-            FileWriter.Close()
+                FileWriter.Write("<html><head>")
+                FileWriter.Write("<title>Fenredex Forensic Suite Report</title>")
+                FileWriter.Write(Style)
+                FileWriter.Write("</head><body>")
+                FileWriter.Write(Body)
+                FileWriter.Write("</body></html>")
+            End Using
 
 
             If Encrypted Then
@@ -270,10 +271,10 @@ Partial Module ReportGroups
 
                 id = CType(cmd.ExecuteScalar(), Integer)
 
-                cn.Close()
-
             Catch x As Exception
                 MsgBox(x.Message.ToString)
+            Finally
+                cn.Close()
             End Try
 
             Return id

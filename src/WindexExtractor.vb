@@ -109,6 +109,7 @@ Partial Module ReportGroups
 
                         MsgBox("No valid data found. Scan Aborted.")
                         RaiseEvent CheckPoint("DONE", False)
+                        Exit Sub
 
                     Else
 
@@ -296,7 +297,7 @@ Partial Module ReportGroups
             If IncludeFront Then
                 strTemp = MainStr.Substring(MainStr.IndexOf(TypeStr), MainStr.IndexOf(EndStr, MainStr.IndexOf(TypeStr)) - MainStr.IndexOf(TypeStr))
             Else
-                strTemp = (MainStr.Substring(MainStr.IndexOf(TypeStr) + TypeStr.Length, MainStr.IndexOf(EndStr, MainStr.IndexOf(TypeStr) + TypeStr.Length) - MainStr.IndexOf(TypeStr) + TypeStr.Length))
+                strTemp = (MainStr.Substring(MainStr.IndexOf(TypeStr) + TypeStr.Length, MainStr.IndexOf(EndStr, MainStr.IndexOf(TypeStr) + TypeStr.Length) - (MainStr.IndexOf(TypeStr) + TypeStr.Length)))
             End If
             Return strTemp
         End Function
@@ -341,7 +342,7 @@ Partial Module ReportGroups
                                 l(7) & l(6) & l(5) & l(4), l(3) & l(2) & l(1) & l(0))
                                 str1(0) = CleanString(DataFromType(s, "~U:", " ", False))
                                 str1(1) = CleanString(DataFromType(s, "http", "HTTP", True))
-                                str1(2) = CleanString(DataFromType(s, "Content-Type:", " ", False))
+                                str1(2) = CleanString(DataFromType(s, "Content-Type: ", " ", False))
 
                                 Dim carray As String() = {"Content-", "Transfer-", "ETag:", "~U:", "X-Junk:", "X-Cache:"}
 

@@ -6,14 +6,16 @@ Public Class RunTests
     ' a folder with dated files, a picture, a subfolder and a name that holds a keyword
     Private Function MakeTarget() As String
         Dim Target As String = Path.Combine(Folder, "target")
-        Directory.CreateDirectory(Path.Combine(Target, "sub"))
+        Directory.CreateDirectory(Path.Combine(Target, "sub", "deeper"))
         File.WriteAllText(Path.Combine(Target, "notes.txt"), "notes")
         File.SetLastWriteTime(Path.Combine(Target, "notes.txt"), New Date(2020, 5, 5, 12, 0, 0))
         File.WriteAllText(Path.Combine(Target, "secret-plan.doc"), "plan")
         Using Picture As New Bitmap(8, 8)
             Picture.Save(Path.Combine(Target, "photo.bmp"), ImageFormat.Bmp)
         End Using
+        File.WriteAllText(Path.Combine(Target, "damaged.jpg"), "not a picture")
         File.WriteAllText(Path.Combine(Target, "sub", "inner.txt"), "inner")
+        File.WriteAllText(Path.Combine(Target, "sub", "deeper", "deep.txt"), "deep")
         Return Target
     End Function
 
@@ -43,10 +45,13 @@ Public Class RunTests
         Assert.Equal({"Directory Profile", "First look", Target, "Case A"}, Row.Skip(1))
         Dim Report As String = LastReport()
         Assert.Contains("<td><font color=red>secret-plan.doc</font></td>", Report)
-        Assert.Contains("<font color=#FF0000>" & CStr(File.GetLastWriteTimeUtc(Path.Combine(Target, "notes.txt"))) & "</font>", Report)
-        Assert.Contains("<td><img src=" & CStr(Row(0)) & "_FILES/0bmp></img></td>", Report)
-        Assert.True(File.Exists("reports/" & CStr(Row(0)) & "_FILES/0bmp"))
-        Assert.Contains("<b>DIRECTORY:</b> <i>" & Path.Combine(Target, "sub") & "</i>", Report)
+        Assert.Contains("<font color=#FF0000>" & CStr(File.GetLastWriteTime(Path.Combine(Target, "notes.txt"))) & "</font>", Report)
+        Assert.Contains("<td><img src=" & CStr(Row(0)) & "_FILES/0.bmp></img></td>", Report)
+        Assert.True(File.Exists("reports/" & CStr(Row(0)) & "_FILES/0.bmp"))
+        Assert.Contains("<td>damaged.jpg</td><td><font color=red>Access Denied. [", Report)
+        ' a folder's table comes before the tables of its subfolders
+        Dim SubTable As Integer = Report.IndexOf("<b>DIRECTORY:</b> <i>" & Path.Combine(Target, "sub") & "</i>")
+        Assert.InRange(SubTable, 0, Report.IndexOf("<b>DIRECTORY:</b> <i>" & Path.Combine(Target, "sub", "deeper") & "</i>"))
         Assert.Contains("<td>inner.txt</td><td> Text Document</td>", Report)
         Assert.Contains("<b>Description / Notes: </b>First look", Report)
         ' the run ends on the Reports tab with the page reset
@@ -121,7 +126,8 @@ Public Class RunTests
         Dim Cache As String = Path.Combine(Folder, "profile", "Content.IE5")
         Directory.CreateDirectory(Cache)
         File.WriteAllBytes(Path.Combine(Cache, "index.dat"), IndexDat("Client UrlCache MMF Ver 5.2", New Byte(7) {}, _
-            UrlRecord(VisitTime, "http://cache.example.com/a.gif HTTP/1.1 200 OK Content-Type: image/gif ETag: ""1"" ~U:examiner and more")))
+            UrlRecord(VisitTime, "http://cache.example.com/a.gif HTTP/1.1 200 OK Content-Type: image/gif ETag: ""1"" ~U:examiner and more"), _
+            UrlRecord(VisitTime, "http://cache.example.com/b.png HTTP/1.1 200 OK Content-Type: image/png ETag: ""2"" ~U:guest x")))
         AddCase("Case A")
         Dim Main As FileData = StartProgram()
         OpenCase(Main, "Case A")
@@ -133,7 +139,8 @@ Public Class RunTests
         Dim Report As String = LastReport()
         Assert.Contains("Listing of tracking files:</b></td></tr><tr><td><a href=""#" & Path.Combine(Cache, "index.dat") & """>", Report)
         Assert.Contains("<tr><td>This is a cache file.</td></tr>", Report)
-        Assert.Contains(" - " & CStr(Date.FromFileTime(VisitTime)) & " -  image/gif  - http://cache.example.com/a.gif </td>", Report)
+        Assert.Contains("<td>examiner - " & CStr(Date.FromFileTime(VisitTime)) & " - image/gif - http://cache.example.com/a.gif </td>", Report)
+        Assert.Contains("<td>guest - " & CStr(Date.FromFileTime(VisitTime)) & " - image/png - http://cache.example.com/b.png </td>", Report)
     End Sub
 
     <Fact>

@@ -58,6 +58,39 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
+    Public Sub ApplyingSecurityUndoesAndKeepsTheReportsWhenAReportCannotBeEncrypted()
+        Directory.CreateDirectory("reports")
+        Directory.CreateDirectory("groups")
+        For Each Name As String In {"a", "b", "c"}
+            File.WriteAllText("reports/" & Name & ".htm", "<html>report " & Name & "</html>")
+        Next
+        Core.Communicate.PutSOAP(New ReportGroups.CoverSheet, "groups/1.soap")
+        Dim Security As New Core.Evvetia("pw") With {.Password = "pw", .Encryption = True}
+
+        AnswerMessage(DialogResult.OK)
+        Answer(Function(f) f.GetType.Name = "MessageBoxForm" AndAlso f.Text = "Error Applying Security", Sub(f) f.DialogResult = DialogResult.OK)
+        ' report b is held open by another program
+        Using Held As New FileStream("reports/b.htm", FileMode.Open, FileAccess.Read, FileShare.None)
+            Security.ApplySecurity()
+        End Using
+        Assert.Equal({"reports/a.htm", "reports/b.htm", "reports/c.htm"}, Directory.GetFiles("reports").OrderBy(Function(f) f))
+        Assert.Equal("<html>report c</html>", File.ReadAllText("reports/c.htm"))
+        Assert.Equal({"groups/1.soap"}, Directory.GetFiles("groups"))
+        Assert.Equal({"", False}, SecurityRow())
+    End Sub
+
+    <Fact>
+    Public Sub DecryptingWithAWrongPasswordLeavesBothFilesFree()
+        File.WriteAllText("a.htm", "<html>report a</html>")
+        Assert.True(New Core.Evvetia("pw").Encrypt("a.htm", "a.enc"))
+
+        AnswerMessage(DialogResult.OK)
+        Assert.False(New Core.Evvetia("wrong").Decrypt("a.enc", "a.htm"))
+        File.Open("a.enc", FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
+        File.Open("a.htm", FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
+    End Sub
+
+    <Fact>
     Public Sub GateKeeperRefusesAWrongPasswordAndAdmitsTheRightOne()
         Query("UPDATE Security SET HASH = ?", Core.Evvetia.EncryptPassword("pw"))
         Dim Refused As Boolean
@@ -74,6 +107,23 @@ Public Class SecurityTests
         Assert.True(Main.Visible)
         Assert.Equal("Password Enforced", Main.Label17.Text)
         Assert.Equal("Encryption Disabled", Main.Label8.Text)
+    End Sub
+
+    <Fact>
+    Public Sub PasswordIsAskedEvenWhenTheReportListCannotBeRead()
+        Query("UPDATE Security SET HASH = ?", Core.Evvetia.EncryptPassword("pw"))
+        Query("INSERT INTO Reports (FileName, Type, Created, [Report Group]) VALUES ('r1', 'Directory Profile', 'not a date', '')")
+        Dim Asked As Boolean
+        AnswerMessage(DialogResult.OK)
+        Answer(Of GateKeeper)(Sub(g)
+                                  Asked = True
+                                  g.TextBox1.Text = "pw"
+                                  g.Button1.PerformClick()
+                              End Sub)
+        Dim Main As FileData = StartProgram()
+
+        Assert.True(Asked)
+        Assert.Equal("Password Enforced", Main.Label17.Text)
     End Sub
 
     <Fact>
