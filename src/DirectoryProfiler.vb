@@ -29,13 +29,11 @@ Partial Module ReportGroups
 
         Public Sub GetInfo()
             Dim s As String
-            Dim dir As String
             Dim ImageDir As String
             Dim bFirstTime As Boolean
             Dim Extension As String
             Dim Cnt As Integer
             Dim dteCreated, dteLastWritten, dteLastAccessed As Object
-            Dim strOne As String
             Dim nameLen As Integer
 
             Cnt = 0
@@ -212,7 +210,6 @@ Partial Module ReportGroups
             Dim AddToReport As Boolean = False
             Dim strWholeLineTwo As String
             Dim nameLen As Integer
-            Dim strSubUseColor As String
             Dim TableStart As Integer = ReportBody.Length
 
             If Me.IsTagged And CheckforKeywords(s) Then

@@ -18,7 +18,6 @@ Partial Public Class FileData
         'desc: selection changed event for listview - provides tooltip 
         ' on selected
         Try
-            Dim mList As [ListView]
             Dim tmp As String
             Dim red As Integer
             Dim subItem As Windows.Forms.ListViewItem.ListViewSubItem
@@ -26,7 +25,6 @@ Partial Public Class FileData
             Label12.Text = CStr(ListView1.SelectedItems.Item(0).Tag)
 
             tmp = ""
-            mList = DirectCast(sender, [ListView])
             red = 0
             ' Subitems are paired with column headers by position, so a row must not have more
             ' subitems than ListView1 has columns.

@@ -241,8 +241,6 @@ Partial Public Class FileData
     ' handles opening the directory where reports are stored 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' open the reports folder
-        Dim proc As New System.Diagnostics.Process
-        proc.StartInfo.UseShellExecute = True
         System.Diagnostics.Process.Start(System.Environment.CurrentDirectory.ToString & "/reports")
     End Sub
 
@@ -589,7 +587,6 @@ Partial Public Class FileData
         cn.Open()
         Dim dr As OleDbDataReader
         dr = cmd.ExecuteReader
-        Dim i As Integer = 0
 
         Do While dr.Read
             ' setup listview item with all the aguements...

@@ -197,12 +197,11 @@ Partial Module ReportGroups
 
         Public Function CheckforKeywords(ByVal s As String) As Boolean
 
-            Dim bReturn As Boolean = False
             Dim arrKeywords As String()
             Dim output As String
 
             If Me.Keywords = "" Then
-                Return bReturn
+                Return False
             End If
 
             arrKeywords = Me.Keywords.Split(",")
@@ -211,7 +210,7 @@ Partial Module ReportGroups
                     Return True
                 End If
             Next
-            Return bReturn
+            Return False
         End Function
 
         '******************************************************** CreateReport ********************************************************

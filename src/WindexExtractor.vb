@@ -209,7 +209,6 @@ Partial Module ReportGroups
             End If
 
             Dim sOldFile As String
-            Dim File() As String
             Dim TempBinary As Object
 
             Dim n As String
@@ -251,13 +250,9 @@ Partial Module ReportGroups
             ReportBody.Append("<tr><td><br></td></tr><tr><td><b>User - Date - Content<b></td></tr>")
 
             GetTimeZoneBias()
-            Dim index As Integer = 0
-            Dim total As Integer = UBound(arrFiles)
             For Each n In arrFiles
                 RaiseEvent CheckPoint("Processing " & n & "...", False)
 
-                index = index + 1
-                File = n.Split("\")
                 sOldFile = Path.Combine(System.Environment.GetEnvironmentVariable("TMP") & "", "vfs.tmp")
 
                 '++++++++++++++++++++++++++++++++
@@ -324,7 +319,6 @@ Partial Module ReportGroups
 
                     Dim rgx As New System.Text.RegularExpressions.Regex(strMatchPattern, RegexOptions.IgnoreCase Or RegexOptions.CultureInvariant)
                     Dim Matches As MatchCollection = rgx.Matches(strPhrase)
-                    Dim MatchCount As Integer = 0
 
                     For Each urlMatch As Match In Matches
                         Cont = Cont + 1

@@ -4,8 +4,6 @@
 Namespace Global.System.Diagnostics
 
     Public Class Process
-        Public ReadOnly StartInfo As New ProcessStartInfo
-
         Public Shared Function Start(ByVal FileName As String) As Object
             Dim Opener As New ProcessStartInfo("xdg-open", """" & FileName & """")
             Opener.UseShellExecute = False
