@@ -159,7 +159,7 @@ Partial Public Class FileData
         Dim thisMenuItem As MenuItem
         ' Relies on the menu layout: the second submenu of the first top-level menu holds one
         ' entry per report group, and all of them are unchecked.
-        For Each thisMenuItem In CType(MainMenu1.MenuItems(0), System.Windows.Forms.MenuItem).MenuItems(1).MenuItems
+        For Each thisMenuItem In MainMenu1.MenuItems(0).MenuItems(1).MenuItems
             thisMenuItem.Checked = False
         Next thisMenuItem
         Me.Text = "Fenredex Forensic Suite"
@@ -296,7 +296,7 @@ Partial Public Class FileData
     ''' </summary>
     Private Sub MenuItem14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem14.Click
         Dim thisMenuItem As MenuItem
-        For Each thisMenuItem In CType(MainMenu1.MenuItems(0), System.Windows.Forms.MenuItem).MenuItems(1).MenuItems
+        For Each thisMenuItem In MainMenu1.MenuItems(0).MenuItems(1).MenuItems
             thisMenuItem.Checked = False
         Next thisMenuItem
         Me.Text = "Fenredex Forensic Suite"

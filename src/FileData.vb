@@ -480,7 +480,7 @@ Partial Public Class FileData
         DB.Close()
 
         ' sets the FadeEfx checkstate on the menu
-        CType(CType(MainMenu1.MenuItems(1), Menu).MenuItems(0), MenuItem).Checked = EffectsEnabled
+        MainMenu1.MenuItems(1).MenuItems(0).Checked = EffectsEnabled
 
         ' updates all owned forms
         Dim [of] As QuaraliaForm
@@ -496,7 +496,7 @@ Partial Public Class FileData
     ' update report groups
     Private Sub UpdateReportGroupMenu()
         ' fix reports menu (removes all children from the reportgroups menu)
-        CType(CType(MainMenu1.MenuItems(0), Menu).MenuItems(0), Menu).MenuItems.Clear()
+        MainMenu1.MenuItems(0).MenuItems(0).MenuItems.Clear()
         Me.ListBox1.Items.Clear()
         ReportGroupDates.Clear()
         ReportGroupNotes.Clear()
@@ -515,12 +515,12 @@ Partial Public Class FileData
                     ' receives a name that matches Groups.[Group Name].
                     ReportGroupName = dr("Group Name") & " [ACTIVE]"
                     ' adds a menu item to the select group function
-                    CType(CType(MainMenu1.MenuItems(0), Menu).MenuItems(0), Menu).MenuItems.Add(dr("Group Name"), AddressOf ProcessReportGroupChange).Checked = True
+                    MainMenu1.MenuItems(0).MenuItems(0).MenuItems.Add(dr("Group Name"), AddressOf ProcessReportGroupChange).Checked = True
                     Me.ListBox1.Items.Add(ReportGroupName)
                 Else
                     ReportGroupName = dr("Group Name")
                     ' adds a menu item to the select group function
-                    CType(CType(MainMenu1.MenuItems(0), Menu).MenuItems(0), Menu).MenuItems.Add(dr("Group Name"), AddressOf ProcessReportGroupChange).Checked = False
+                    MainMenu1.MenuItems(0).MenuItems(0).MenuItems.Add(dr("Group Name"), AddressOf ProcessReportGroupChange).Checked = False
                     Me.ListBox1.Items.Add(ReportGroupName)
                 End If
                 If dr("Notes") = "" Then
@@ -614,7 +614,7 @@ Partial Public Class FileData
     Private Sub ProcessReportGroupChange(ByVal Sender As Object, ByVal e As System.EventArgs)
         ' deselect everything 
         Dim m As MenuItem
-        For Each m In CType(CType(MainMenu1.MenuItems(0), Menu).MenuItems(0), Menu).MenuItems
+        For Each m In MainMenu1.MenuItems(0).MenuItems(0).MenuItems
             m.Checked = False
         Next
 
@@ -645,7 +645,7 @@ Partial Public Class FileData
     Private Sub ProcessReportGroupChange(ByVal ReportGroup As String)
         ' deselect everything 
         Dim mx As MenuItem
-        For Each mx In CType(CType(MainMenu1.MenuItems(0), Menu).MenuItems(0), Menu).MenuItems
+        For Each mx In MainMenu1.MenuItems(0).MenuItems(0).MenuItems
             mx.Checked = False
         Next
 
@@ -670,11 +670,11 @@ Partial Public Class FileData
     Private Sub ContextMenu1_Popup(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContextMenu1.Popup
         ' disable functions if no items are selected
         If Me.ListView1.SelectedItems.Count <= 0 Then
-            CType(Me.ContextMenu1, Menu).MenuItems(0).Enabled = False
-            CType(Me.ContextMenu1, Menu).MenuItems(1).Enabled = False
+            Me.ContextMenu1.MenuItems(0).Enabled = False
+            Me.ContextMenu1.MenuItems(1).Enabled = False
         Else
-            CType(Me.ContextMenu1, Menu).MenuItems(0).Enabled = True
-            CType(Me.ContextMenu1, Menu).MenuItems(1).Enabled = True
+            Me.ContextMenu1.MenuItems(0).Enabled = True
+            Me.ContextMenu1.MenuItems(1).Enabled = True
         End If
     End Sub
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
