@@ -32,11 +32,11 @@ Partial Module ReportGroups
             Dim ImageDir As String
             Dim bFirstTime As Boolean
             Dim Extension As String
-            Dim Cnt As Integer
+            Dim ImageCount As Integer
             Dim dteCreated, dteLastWritten, dteLastAccessed As Object
             Dim nameLen As Integer
 
-            Cnt = 0
+            ImageCount = 0
             ExtList = Core.Util.ExtensionList()
             RaiseEvent CheckPoint("Starting ... ", False)
             Dim entries As String() = Directory.GetFileSystemEntries(Me.TargetDirectory)
@@ -79,7 +79,7 @@ Partial Module ReportGroups
                 dteLastWritten = File.GetLastWriteTime(s)
                 If Directory.Exists(s) Then
                     If IncludeSubDir Then
-                        WriteSubTable(s, ImageDir, Cnt)
+                        WriteSubTable(s, ImageDir, ImageCount)
                     Else
                         If Me.IsTagged And CheckforKeywords(Path.GetFileName(s)) Then
                             AddToReport = True
@@ -125,13 +125,13 @@ Partial Module ReportGroups
 
                         'Call image shrinker to create thumbnail
                         Try
-                            ShrinkCopyImage(s, ImageDir & "/" & Cnt.ToString & "." & Extension)
-                            If System.IO.File.GetAttributes(ImageDir & "/" & Cnt.ToString & "." & Extension) = FileAttributes.ReadOnly Then
-                                System.IO.File.SetAttributes(ImageDir & "/" & Cnt.ToString & "." & Extension, FileAttributes.Normal)
+                            ShrinkCopyImage(s, ImageDir & "/" & ImageCount.ToString & "." & Extension)
+                            If System.IO.File.GetAttributes(ImageDir & "/" & ImageCount.ToString & "." & Extension) = FileAttributes.ReadOnly Then
+                                System.IO.File.SetAttributes(ImageDir & "/" & ImageCount.ToString & "." & Extension, FileAttributes.Normal)
                             End If
 
-                            strWholeLine = strWholeLine & "<td><img src=" & ImageDir.Replace("reports/", "") & "/" & Cnt.ToString & "." & Extension & "></img></td>"
-                            Cnt = Cnt + 1
+                            strWholeLine = strWholeLine & "<td><img src=" & ImageDir.Replace("reports/", "") & "/" & ImageCount.ToString & "." & Extension & "></img></td>"
+                            ImageCount = ImageCount + 1
                         Catch ex As Exception
                             ' a picture that cannot be read is reported as in the subfolder tables
                             strWholeLine = strWholeLine & "<td><font color=red>Access Denied. [" & ex.Message.ToString & "]</font></td>"
@@ -204,7 +204,7 @@ Partial Module ReportGroups
             Return False
         End Function
 
-        Private Sub WriteSubTable(ByVal s As String, ByRef fileDir As String, ByRef tempFile As Integer)
+        Private Sub WriteSubTable(ByVal s As String, ByRef ImageDir As String, ByRef ImageCount As Integer)
             Dim bSubFirstTime As Boolean = True
             RaiseEvent CheckPoint("Processing " & s.ToString & " ...", False)
             Dim AddToReport As Boolean = False
@@ -232,7 +232,7 @@ Partial Module ReportGroups
                         dteLastWrite = File.GetLastWriteTime(strFilePath)
 
                         If Directory.Exists(strFilePath) Then
-                            WriteSubTable(strFilePath, fileDir, tempFile)
+                            WriteSubTable(strFilePath, ImageDir, ImageCount)
                         Else
                             If bSubFirstTime Then
                                 strWholeLineTwo = strWholeLineTwo & "<tr bgcolor=" & Me.AlternateColor & ">"
@@ -267,9 +267,9 @@ Partial Module ReportGroups
 
                                 RaiseEvent CheckPoint("Imaging file " & Path.GetFileName(strFilePath) & " ...", False)
                                 'Call image shrinker to create thumbnail
-                                ShrinkCopyImage(strFilePath, fileDir & "/" & tempFile.ToString & "." & Extension)
-                                strWholeLineTwo = strWholeLineTwo & "<td><img src=" & fileDir.Replace("reports/", "") & "/" & tempFile.ToString & "." & Extension & "></img></td>"
-                                tempFile = tempFile + 1
+                                ShrinkCopyImage(strFilePath, ImageDir & "/" & ImageCount.ToString & "." & Extension)
+                                strWholeLineTwo = strWholeLineTwo & "<td><img src=" & ImageDir.Replace("reports/", "") & "/" & ImageCount.ToString & "." & Extension & "></img></td>"
+                                ImageCount = ImageCount + 1
 
                             Else
                                 If IsNothing(ExtList(Extension)) = False Then

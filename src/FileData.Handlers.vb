@@ -19,20 +19,20 @@ Partial Public Class FileData
         ' on selected
         Try
             Dim tmp As String
-            Dim red As Integer
+            Dim Column As Integer
             Dim subItem As Windows.Forms.ListViewItem.ListViewSubItem
 
             Label12.Text = CStr(ListView1.SelectedItems.Item(0).Tag)
 
             tmp = ""
-            red = 0
+            Column = 0
             ' Subitems are paired with column headers by position, so a row must not have more
             ' subitems than ListView1 has columns.
             For Each subItem In ListView1.SelectedItems.Item(0).SubItems
                 ' For columns "Name" and "Size" and subitems "a.txt" and "12" this builds "Name:
                 ' a.txt" CR LF "Size: 12" CR LF. Trim below drops the final line break.
-                tmp = tmp & ListView1.Columns(red).Text & ": " & subItem.Text & (vbCr & vbLf)
-                red += 1
+                tmp = tmp & ListView1.Columns(Column).Text & ": " & subItem.Text & (vbCr & vbLf)
+                Column += 1
             Next subItem
             ' Clearing first leaves only the text for the current row on the control.
             ReportToolTip.RemoveAll()

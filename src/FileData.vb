@@ -455,9 +455,9 @@ Partial Public Class FileData
         EffectsEnabled = SetVal
 
         ' updates all owned forms
-        Dim [of] As QuaraliaForm
-        For Each [of] In OwnedForms
-            [of].EffectsEnabled = EffectsEnabled
+        Dim OwnedForm As QuaraliaForm
+        For Each OwnedForm In OwnedForms
+            OwnedForm.EffectsEnabled = EffectsEnabled
         Next
 
         ' update information shared amung assemblies
@@ -483,9 +483,9 @@ Partial Public Class FileData
         MainMenu1.MenuItems(1).MenuItems(0).Checked = EffectsEnabled
 
         ' updates all owned forms
-        Dim [of] As QuaraliaForm
-        For Each [of] In OwnedForms
-            [of].EffectsEnabled = EffectsEnabled
+        Dim OwnedForm As QuaraliaForm
+        For Each OwnedForm In OwnedForms
+            OwnedForm.EffectsEnabled = EffectsEnabled
         Next
 
         ' update information shared amung assemblies

@@ -198,15 +198,15 @@ Partial Module ReportGroups
         Public Function CheckforKeywords(ByVal s As String) As Boolean
 
             Dim arrKeywords As String()
-            Dim output As String
+            Dim Keyword As String
 
             If Me.Keywords = "" Then
                 Return False
             End If
 
             arrKeywords = Me.Keywords.Split(",")
-            For Each output In arrKeywords
-                If output.Trim <> "" And s.ToLower.IndexOf(output.Trim.ToLower) >= 0 Then
+            For Each Keyword In arrKeywords
+                If Keyword.Trim <> "" And s.ToLower.IndexOf(Keyword.Trim.ToLower) >= 0 Then
                     Return True
                 End If
             Next

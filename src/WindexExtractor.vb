@@ -208,7 +208,7 @@ Partial Module ReportGroups
                 System.IO.Directory.CreateDirectory("reports/")
             End If
 
-            Dim sOldFile As String
+            Dim sTempFile As String
             Dim TempBinary As Object
 
             Dim n As String
@@ -253,22 +253,22 @@ Partial Module ReportGroups
             For Each n In arrFiles
                 RaiseEvent CheckPoint("Processing " & n & "...", False)
 
-                sOldFile = Path.Combine(System.Environment.GetEnvironmentVariable("TMP") & "", "vfs.tmp")
+                sTempFile = Path.Combine(System.Environment.GetEnvironmentVariable("TMP") & "", "vfs.tmp")
 
                 '++++++++++++++++++++++++++++++++
-                System.IO.File.Copy(n, sOldFile, True)
-                TempBinary = RSBinaryToString(ReadBinaryFile(sOldFile))
+                System.IO.File.Copy(n, sTempFile, True)
+                TempBinary = RSBinaryToString(ReadBinaryFile(sTempFile))
 
                 FindLinks("URL ", CStr(TempBinary), n)
-                FindCookies(sOldFile)
+                FindCookies(sTempFile)
                 Try
-                    System.IO.File.Delete(sOldFile)
+                    System.IO.File.Delete(sTempFile)
                 Catch ex As Exception
                     MsgBox("Could not delete all temp files.")
                 End Try
             Next
             ReportBody.Append("<tr><td><b>End of Report</b></td></tr></table></body></html>")
-            If System.IO.File.Exists(sOldFile) Then System.IO.File.Delete(sOldFile)
+            If System.IO.File.Exists(sTempFile) Then System.IO.File.Delete(sTempFile)
         End Sub
 
         Private Sub GetTimeZoneBias()
@@ -565,7 +565,7 @@ Partial Module ReportGroups
         End Function
 
         Private Sub FindCookies(ByVal FileName As String)
-            Dim cString, MHW As String
+            Dim cString, Cookie As String
 
             Dim Matches As MatchCollection
             cString = ReadNonBinaryFile(FileName)
@@ -575,20 +575,20 @@ Partial Module ReportGroups
             For Each cookieMatch As Match In Matches
                 Dim bAddToReport As Boolean = False
                 Try
-                    MHW = cString.Substring(cookieMatch.Index, cString.IndexOf(".txt", cookieMatch.Index) - cookieMatch.Index + 4)
-                    If Me.IsTagged And CheckforKeywords(MHW) Then
+                    Cookie = cString.Substring(cookieMatch.Index, cString.IndexOf(".txt", cookieMatch.Index) - cookieMatch.Index + 4)
+                    If Me.IsTagged And CheckforKeywords(Cookie) Then
                         bAddToReport = True
-                        MHW = "<tr><td><font color=red>" & HtmlText(MHW) & "</font></td></tr>"
+                        Cookie = "<tr><td><font color=red>" & HtmlText(Cookie) & "</font></td></tr>"
                     Else
-                        MHW = "<tr><td>" & HtmlText(MHW) & "</td></tr>"
+                        Cookie = "<tr><td>" & HtmlText(Cookie) & "</td></tr>"
                     End If
 
                     If Me.OnlyShowRelevant Then
                         If bAddToReport Then
-                            ReportBody.Append(MHW)
+                            ReportBody.Append(Cookie)
                         End If
                     Else
-                        ReportBody.Append(MHW)
+                        ReportBody.Append(Cookie)
                     End If
                 Catch
 
