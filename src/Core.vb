@@ -68,13 +68,13 @@ Public Module Core
 
         Public ReadOnly Property AsmName() As String
             Get
-                Return myType.Assembly.GetName().Name.ToString()
+                Return myType.Assembly.GetName().Name
             End Get
         End Property
 
         Public ReadOnly Property AsmFQName() As String
             Get
-                Return myType.Assembly.GetName().FullName.ToString()
+                Return myType.Assembly.GetName().FullName
             End Get
         End Property
 
@@ -290,7 +290,7 @@ Public Module Core
                 For Each File In System.IO.Directory.GetFileSystemEntries("reports/")
                     If Not System.IO.Directory.Exists(File) Then
                         If System.IO.File.Exists(File) Then
-                            RaiseEvent CheckPoint("Encrypting " & File.ToString & " ...", True)
+                            RaiseEvent CheckPoint("Encrypting " & File & " ...", True)
                             Result = Encrypt(File, "reports/" & System.IO.Path.GetFileNameWithoutExtension(File) & ".enc")
                             If Not Result Then
                                 Exit For
@@ -302,7 +302,7 @@ Public Module Core
                     For Each File In System.IO.Directory.GetFileSystemEntries("groups/")
                         If Not System.IO.Directory.Exists(File) Then
                             If System.IO.File.Exists(File) Then
-                                RaiseEvent CheckPoint("Encrypting " & File.ToString & " ...", True)
+                                RaiseEvent CheckPoint("Encrypting " & File & " ...", True)
                                 Result = Encrypt(File, "groups/" & System.IO.Path.GetFileNameWithoutExtension(File) & ".enc")
                                 If Not Result Then
                                     Exit For
@@ -317,7 +317,7 @@ Public Module Core
                         If Not System.IO.Directory.Exists(File) Then
                             If System.IO.File.Exists(File) Then
                                 If System.IO.Path.GetExtension(File) = ".htm" Then
-                                    RaiseEvent CheckPoint("Deleting " & File.ToString & " ...", True)
+                                    RaiseEvent CheckPoint("Deleting " & File & " ...", True)
                                     System.IO.File.Delete(File)
                                 End If
                             End If
@@ -327,7 +327,7 @@ Public Module Core
                         If Not System.IO.Directory.Exists(File) Then
                             If System.IO.File.Exists(File) Then
                                 If System.IO.Path.GetExtension(File) = ".soap" Then
-                                    RaiseEvent CheckPoint("Deleting " & File.ToString & " ...", True)
+                                    RaiseEvent CheckPoint("Deleting " & File & " ...", True)
                                     System.IO.File.Delete(File)
                                 End If
                             End If
@@ -353,7 +353,7 @@ Public Module Core
                         If Not System.IO.Directory.Exists(File) Then
                             If System.IO.File.Exists(File) Then
                                 If System.IO.Path.GetExtension(File) = ".enc" Then
-                                    RaiseEvent CheckPoint("Deleting " & File.ToString & " ...", True)
+                                    RaiseEvent CheckPoint("Deleting " & File & " ...", True)
                                     System.IO.File.Delete(File)
                                 End If
                             End If
@@ -379,7 +379,7 @@ Public Module Core
                 For Each File In System.IO.Directory.GetFileSystemEntries("reports/")
                     If Not System.IO.Directory.Exists(File) Then
                         If System.IO.File.Exists(File) Then
-                            RaiseEvent CheckPoint("Decrypting " & File.ToString & " ...", True)
+                            RaiseEvent CheckPoint("Decrypting " & File & " ...", True)
                             Result = Decrypt(File, "reports/" & System.IO.Path.GetFileNameWithoutExtension(File) & ".htm")
                             If Not Result Then
                                 Exit For
@@ -391,7 +391,7 @@ Public Module Core
                     For Each File In System.IO.Directory.GetFileSystemEntries("groups/")
                         If Not System.IO.Directory.Exists(File) Then
                             If System.IO.File.Exists(File) Then
-                                RaiseEvent CheckPoint("Decrypting " & File.ToString & " ...", True)
+                                RaiseEvent CheckPoint("Decrypting " & File & " ...", True)
                                 Result = Decrypt(File, "groups/" & System.IO.Path.GetFileNameWithoutExtension(File) & ".soap")
                                 If Not Result Then
                                     Exit For
@@ -406,7 +406,7 @@ Public Module Core
                         If Not System.IO.Directory.Exists(File) Then
                             If System.IO.File.Exists(File) Then
                                 If System.IO.Path.GetExtension(File) = ".enc" Then
-                                    RaiseEvent CheckPoint("Deleting " & File.ToString & " ...", True)
+                                    RaiseEvent CheckPoint("Deleting " & File & " ...", True)
                                     System.IO.File.Delete(File)
                                 End If
                             End If
@@ -416,7 +416,7 @@ Public Module Core
                         If Not System.IO.Directory.Exists(File) Then
                             If System.IO.File.Exists(File) Then
                                 If System.IO.Path.GetExtension(File) = ".enc" Then
-                                    RaiseEvent CheckPoint("Deleting " & File.ToString & " ...", True)
+                                    RaiseEvent CheckPoint("Deleting " & File & " ...", True)
                                     System.IO.File.Delete(File)
                                 End If
                             End If
@@ -440,7 +440,7 @@ Public Module Core
                         If Not System.IO.Directory.Exists(File) Then
                             If System.IO.File.Exists(File) Then
                                 If System.IO.Path.GetExtension(File) = ".htm" Then
-                                    RaiseEvent CheckPoint("Deleting " & File.ToString & " ...", True)
+                                    RaiseEvent CheckPoint("Deleting " & File & " ...", True)
                                     Try
                                         System.IO.File.Delete(File)
                                     Catch ex As Exception

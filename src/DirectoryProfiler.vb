@@ -53,7 +53,7 @@ Partial Module ReportGroups
 
             ReportBody.Append("<table " & Me.CellPadding & " " & Me.CellSpacing & "><tr><td colspan=5><b>Fenredex Directory Profiler Report</b> - Created " & Date.Now & "</td></tr>")
             ReportBody.Append("<tr><td colspan=5><b>Report Group / Case Tag: </b>" & FileData.ActiveReportGroup & "</td></tr>")
-            ReportBody.Append("<tr><td colspan=5><b>Target Directory: </b>" & Me.TargetDirectory.ToString & "</td></tr>")
+            ReportBody.Append("<tr><td colspan=5><b>Target Directory: </b>" & Me.TargetDirectory & "</td></tr>")
             If Me.IsDated Then
                 ReportBody.Append("<tr><td colspan=5><b>Target Date Range: </b>" & Me.StartDate.ToShortDateString & " to " & Me.EndDate.ToShortDateString & "</td></tr>")
             Else
@@ -134,7 +134,7 @@ Partial Module ReportGroups
                             ImageCount = ImageCount + 1
                         Catch ex As Exception
                             ' a picture that cannot be read is reported as in the subfolder tables
-                            strWholeLine = strWholeLine & "<td><font color=red>Access Denied. [" & ex.Message.ToString & "]</font></td>"
+                            strWholeLine = strWholeLine & "<td><font color=red>Access Denied. [" & ex.Message & "]</font></td>"
                         End Try
 
 
@@ -206,7 +206,7 @@ Partial Module ReportGroups
 
         Private Sub WriteSubTable(ByVal s As String, ByRef ImageDir As String, ByRef ImageCount As Integer)
             Dim bSubFirstTime As Boolean = True
-            RaiseEvent CheckPoint("Processing " & s.ToString & " ...", False)
+            RaiseEvent CheckPoint("Processing " & s & " ...", False)
             Dim AddToReport As Boolean = False
             Dim strWholeLineTwo As String
             Dim nameLen As Integer
@@ -214,9 +214,9 @@ Partial Module ReportGroups
 
             If Me.IsTagged And CheckforKeywords(s) Then
                 AddToReport = True
-                strWholeLineTwo = "<tr bgcolor=" & Me.HeaderColor & "><td colspan=5><b>DIRECTORY:</b> <i><font color=red>" & s.ToString & "</font></i></td></tr>"
+                strWholeLineTwo = "<tr bgcolor=" & Me.HeaderColor & "><td colspan=5><b>DIRECTORY:</b> <i><font color=red>" & s & "</font></i></td></tr>"
             Else
-                strWholeLineTwo = "<tr bgcolor=" & Me.HeaderColor & "><td colspan=5><b>DIRECTORY:</b> <i>" & s.ToString & "</i></td></tr>"
+                strWholeLineTwo = "<tr bgcolor=" & Me.HeaderColor & "><td colspan=5><b>DIRECTORY:</b> <i>" & s & "</i></td></tr>"
             End If
 
             ' Create an array representing the files in the 
@@ -308,7 +308,7 @@ Partial Module ReportGroups
                         'END REGULAR FILE PORTION ++++++++++++++++++++++++++++
 
                     Catch ex As Exception
-                        strWholeLineTwo = strWholeLineTwo & "<tr><td colspan=5><font color=red>Access Denied. [" & ex.Message.ToString & "]</font></td></tr>"
+                        strWholeLineTwo = strWholeLineTwo & "<tr><td colspan=5><font color=red>Access Denied. [" & ex.Message & "]</font></td></tr>"
                     End Try
                     bSubFirstTime = Not bSubFirstTime
 
@@ -317,11 +317,11 @@ Partial Module ReportGroups
                 Return
 
             Catch ex As Exception
-                strWholeLineTwo = strWholeLineTwo & "<tr><td colspan=5><font color=red>Access Denied. [" & ex.Message.ToString & "]</font></td></tr>"
+                strWholeLineTwo = strWholeLineTwo & "<tr><td colspan=5><font color=red>Access Denied. [" & ex.Message & "]</font></td></tr>"
                 AddToReport = True
                 Return
             Finally
-                strWholeLineTwo = strWholeLineTwo & "<tr bgcolor=" & Me.HeaderColor & "><td colspan=5><b>END DIRECTORY:</b> <i>" & s.ToString & "</i></td></tr>"
+                strWholeLineTwo = strWholeLineTwo & "<tr bgcolor=" & Me.HeaderColor & "><td colspan=5><b>END DIRECTORY:</b> <i>" & s & "</i></td></tr>"
                 If Me.OnlyShowRelevant Then
                     If AddToReport Then
                         ReportBody.Insert(TableStart, strWholeLineTwo)

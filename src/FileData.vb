@@ -23,7 +23,7 @@ Partial Public Class FileData
     Private Sub FileData_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The database file is resolved against the current working directory when the form loads,
         ' not against the executable's folder.
-        ConnStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & System.Environment.CurrentDirectory.ToString & "\_00db;"
+        ConnStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & System.Environment.CurrentDirectory & "\_00db;"
 
         ' load in assembly information
         aE = New Core.AssemblyExposer(Me.GetType)
@@ -234,14 +234,14 @@ Partial Public Class FileData
         Dim dr As DialogResult
         dr = FolderBrowserDialog1.ShowDialog
         If dr = Windows.Forms.DialogResult.OK Then
-            TextBox2.Text = FolderBrowserDialog1.SelectedPath.ToString
+            TextBox2.Text = FolderBrowserDialog1.SelectedPath
         End If
     End Sub
 
     ' handles opening the directory where reports are stored 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' open the reports folder
-        System.Diagnostics.Process.Start(System.Environment.CurrentDirectory.ToString & "/reports")
+        System.Diagnostics.Process.Start(System.Environment.CurrentDirectory & "/reports")
     End Sub
 
     ' restores content of a panel
@@ -278,12 +278,12 @@ Partial Public Class FileData
         If Button4.Text = "Select Directory" Then
             dr = FolderBrowserDialog2.ShowDialog
             If dr = Windows.Forms.DialogResult.OK Then
-                TextBox4.Text = FolderBrowserDialog2.SelectedPath.ToString
+                TextBox4.Text = FolderBrowserDialog2.SelectedPath
             End If
         ElseIf Button4.Text = "Select File" Then
             dr = OpenFileDialog1.ShowDialog()
             If dr = Windows.Forms.DialogResult.OK Then
-                TextBox4.Text = OpenFileDialog1.FileName.ToString
+                TextBox4.Text = OpenFileDialog1.FileName
             End If
         End If
     End Sub

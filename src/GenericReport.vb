@@ -271,7 +271,7 @@ Partial Module ReportGroups
                 id = CType(cmd.ExecuteScalar(), Integer)
 
             Catch x As Exception
-                MsgBox(x.Message.ToString)
+                MsgBox(x.Message)
             Finally
                 cn.Close()
             End Try
@@ -311,7 +311,7 @@ Partial Module ReportGroups
                             System.IO.File.Delete(s)
                         Catch ex As Exception
                             Retval = False
-                            MsgBox("Could not delete file " & s & " - " & ex.Message.ToString)
+                            MsgBox("Could not delete file " & s & " - " & ex.Message)
                         End Try
                     Next
                     Try
